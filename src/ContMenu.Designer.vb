@@ -1,0 +1,228 @@
+Partial Class ContMenu
+    Inherits System.Windows.Forms.Form
+
+    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Windows フォーム デザイナで必要です。
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
+    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents menuEnd As System.Windows.Forms.MenuItem
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents MenuFile0 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuFile1 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuFile2 As System.Windows.Forms.MenuItem
+    Friend WithEvents menuCalc As System.Windows.Forms.MenuItem
+    Friend WithEvents UseFileA As System.Windows.Forms.MenuItem
+    Friend WithEvents UseFileA1 As System.Windows.Forms.MenuItem
+    Friend WithEvents UseFileA2 As System.Windows.Forms.MenuItem
+    Friend WithEvents UseFileA3 As System.Windows.Forms.MenuItem
+    Friend WithEvents UseFileA4 As System.Windows.Forms.MenuItem
+    Friend WithEvents UseFileA5 As System.Windows.Forms.MenuItem
+    Friend WithEvents UseFileA6 As System.Windows.Forms.MenuItem
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuFile4 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuFile5 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuFile6 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuFile7 As System.Windows.Forms.MenuItem
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    '注釈: 以下のプロシージャは Windows フォーム デザイナで必要です。
+    'Windows フォーム デザイナを使用して変更できます。  
+    'コード エディタを使って変更しないでください。
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Me.MainMenu1 = New System.Windows.Forms.MainMenu(Me.components)
+        Me.MenuItem1 = New System.Windows.Forms.MenuItem
+        Me.MenuFile0 = New System.Windows.Forms.MenuItem
+        Me.MenuFile1 = New System.Windows.Forms.MenuItem
+        Me.MenuFile2 = New System.Windows.Forms.MenuItem
+        Me.MenuFile4 = New System.Windows.Forms.MenuItem
+        Me.MenuFile5 = New System.Windows.Forms.MenuItem
+        Me.MenuFile6 = New System.Windows.Forms.MenuItem
+        Me.MenuFile7 = New System.Windows.Forms.MenuItem
+        Me.MenuItem2 = New System.Windows.Forms.MenuItem
+        Me.MenuItem3 = New System.Windows.Forms.MenuItem
+        Me.UseFileA = New System.Windows.Forms.MenuItem
+        Me.UseFileA1 = New System.Windows.Forms.MenuItem
+        Me.UseFileA2 = New System.Windows.Forms.MenuItem
+        Me.UseFileA3 = New System.Windows.Forms.MenuItem
+        Me.UseFileA4 = New System.Windows.Forms.MenuItem
+        Me.UseFileA5 = New System.Windows.Forms.MenuItem
+        Me.UseFileA6 = New System.Windows.Forms.MenuItem
+        Me.menuCalc = New System.Windows.Forms.MenuItem
+        Me.menuEnd = New System.Windows.Forms.MenuItem
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.Label4 = New System.Windows.Forms.Label
+        Me.SuspendLayout()
+        '
+        'MainMenu1
+        '
+        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem1, Me.menuCalc, Me.menuEnd})
+        '
+        'MenuItem1
+        '
+        Me.MenuItem1.Index = 0
+        Me.MenuItem1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuFile0, Me.MenuFile1, Me.MenuFile2, Me.MenuFile4, Me.MenuFile5, Me.MenuFile6, Me.MenuFile7, Me.MenuItem2, Me.UseFileA})
+        Me.MenuItem1.Text = "データ          "
+        '
+        'MenuFile0
+        '
+        Me.MenuFile0.Index = 0
+        Me.MenuFile0.Text = "ファイル読み込み"
+        '
+        'MenuFile1
+        '
+        Me.MenuFile1.Index = 1
+        Me.MenuFile1.Text = "データ入力・修正"
+        '
+        'MenuFile2
+        '
+        Me.MenuFile2.Index = 2
+        Me.MenuFile2.Text = "ファイルへ保存"
+        '
+        'MenuFile4
+        '
+        Me.MenuFile4.Index = 3
+        Me.MenuFile4.Text = "構造の作画"
+        '
+        'MenuFile5
+        '
+        Me.MenuFile5.Index = 4
+        Me.MenuFile5.Text = "要素の生成"
+        '
+        'MenuFile6
+        '
+        Me.MenuFile6.Index = 5
+        Me.MenuFile6.Text = "要素の削除"
+        '
+        'MenuFile7
+        '
+        Me.MenuFile7.Index = 6
+        Me.MenuFile7.Text = "節点の削除"
+        '
+        'MenuItem2
+        '
+        Me.MenuItem2.Index = 7
+        Me.MenuItem2.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem3})
+        Me.MenuItem2.Text = "オプション"
+        '
+        'MenuItem3
+        '
+        Me.MenuItem3.Index = 0
+        Me.MenuItem3.Text = "バックアップファイル作成"
+        '
+        'UseFileA
+        '
+        Me.UseFileA.Index = 8
+        Me.UseFileA.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.UseFileA1, Me.UseFileA2, Me.UseFileA3, Me.UseFileA4, Me.UseFileA5, Me.UseFileA6})
+        Me.UseFileA.Text = "最近使用したファイル"
+        '
+        'UseFileA1
+        '
+        Me.UseFileA1.Index = 0
+        Me.UseFileA1.Text = "UseFileA1"
+        '
+        'UseFileA2
+        '
+        Me.UseFileA2.Index = 1
+        Me.UseFileA2.Text = "UseFileA2"
+        '
+        'UseFileA3
+        '
+        Me.UseFileA3.Index = 2
+        Me.UseFileA3.Text = "UseFileA3"
+        '
+        'UseFileA4
+        '
+        Me.UseFileA4.Index = 3
+        Me.UseFileA4.Text = "UseFileA4"
+        '
+        'UseFileA5
+        '
+        Me.UseFileA5.Index = 4
+        Me.UseFileA5.Text = "UseFileA5"
+        '
+        'UseFileA6
+        '
+        Me.UseFileA6.Index = 5
+        Me.UseFileA6.Text = "UseFileA6"
+        '
+        'menuCalc
+        '
+        Me.menuCalc.Index = 1
+        Me.menuCalc.Text = "グラフ作画　　　　　　"
+        '
+        'menuEnd
+        '
+        Me.menuEnd.Index = 2
+        Me.menuEnd.Text = "終了"
+        '
+        'Label1
+        '
+        Me.Label1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Label1.Location = New System.Drawing.Point(74, 64)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(268, 120)
+        Me.Label1.TabIndex = 0
+        Me.Label1.Text = "Label1"
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label2
+        '
+        Me.Label2.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.Label2.Font = New System.Drawing.Font("ＭＳ ゴシック", 15.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label2.Location = New System.Drawing.Point(144, 16)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(128, 32)
+        Me.Label2.TabIndex = 1
+        Me.Label2.Text = "汎用等高線"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label3
+        '
+        Me.Label3.Location = New System.Drawing.Point(98, 196)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(152, 16)
+        Me.Label3.TabIndex = 2
+        Me.Label3.Text = "説明書（PDFファイル）を参照"
+        '
+        'Label4
+        '
+        Me.Label4.AutoSize = True
+        Me.Label4.Location = New System.Drawing.Point(234, 225)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(187, 12)
+        Me.Label4.TabIndex = 3
+        Me.Label4.Text = "フリーソフト（著作権開放）　　　braberio"
+        '
+        'ContMenu
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 12)
+        Me.ClientSize = New System.Drawing.Size(444, 257)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.Label1)
+        Me.Menu = Me.MainMenu1
+        Me.Name = "ContMenu"
+        Me.Text = "ContMenu"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+End Class
