@@ -318,13 +318,12 @@ Module ContCom
             If k = 0 Then
                 a = (xp - xb) * (xp - xc)
                 w = (yp - yb) * (yp - yc)
-                ' Both the x and y products must be below -EpsL2, so the crossing must lie
-                ' strictly inside both segments on each axis. A segment with no extent along one
-                ' axis never gives kc = 1.
-                If a < -EpsL2 And w < -EpsL2 Then
+                ' The sum of the x and y products must be below -EpsL2, so the crossing must lie
+                ' strictly inside both segments, whatever their direction.
+                If a + w < -EpsL2 Then
                     a = (xp - x1) * (xp - x2)
                     w = (yp - y1) * (yp - y2)
-                    If a < -EpsL2 And w < -EpsL2 Then kc = 1
+                    If a + w < -EpsL2 Then kc = 1
                 End If
             End If
         End If
@@ -1129,16 +1128,14 @@ Module ContCom
                 '
                 If k = 0 Then     '未選択のとき
                     kb = 0
+                    xb = X(n1) - x1
+                    yb = Y(n1) - y1
+                    s = xb * xb + yb * yb   '2乗距離
                     ' nodeelem(j) = 0 means no pick yet, so the first unpicked point seeds sbuffb.
                     If nodeelem(j) = 0 Then
                         kb = 1
-                    Else
-                        xb = X(n1) - x1
-                        yb = Y(n1) - y1
-                        s = xb * xb + yb * yb   '2乗距離
-                        If s < sbuffb Then
-                            kb = 1
-                        End If
+                    ElseIf s < sbuffb Then
+                        kb = 1
                     End If
                     If kb > 0 Then
                         '***************
@@ -1147,7 +1144,7 @@ Module ContCom
                         If j = 2 Then
                             xb = Y(nodeelem(1)) - Y(nodeelem(0))
                             yb = X(nodeelem(1)) - X(nodeelem(0))
-                            slen = -yb * X(n1) + xb * Y(n1)
+                            slen = -xb * x1 + yb * y1
                             sd = xb * X(n1) - yb * Y(n1) + slen
                             xb = xb * xb + yb * yb  '2乗距離
                             xb = Math.Sqrt(xb)

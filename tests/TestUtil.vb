@@ -16,6 +16,31 @@ Public Class TestUtil
     Public Const PointData As String = "プログラム名,Contour" & vbCrLf & "データ種別, 1" & vbCrLf & "点テスト" & vbCrLf &
         "節点数, 3" & vbCrLf & "節点データ" & vbCrLf & " 1, 1.5, 2, 3" & vbCrLf & " 2, 4, 5, 6" & vbCrLf & " 3, 7, 8, -9" & vbCrLf
 
+    ''' <summary>
+    ''' A data file of n x n nodes spaced 10 apart with Z = x + 2y, row by row, and two
+    ''' counter-clockwise elements a cell (kind 0), or the nodes only (kind 1).
+    ''' </summary>
+    Public Shared Function GridData(ByVal n As Integer, ByVal kind As Integer) As String
+        Dim s As String = "プログラム名,Contour" & vbCrLf & "データ種別," & kind & vbCrLf & "格子" & vbCrLf & "節点数," & n * n & vbCrLf
+        Dim i, j, k As Integer
+        If kind = 0 Then
+            s &= "要素数," & 2 * (n - 1) * (n - 1) & vbCrLf & "要素データ" & vbCrLf
+            For j = 0 To n - 2
+                For i = 1 To n - 1
+                    k = j * n + i
+                    s &= "0," & k & "," & k + 1 & "," & k + n + 1 & vbCrLf & "0," & k & "," & k + n + 1 & "," & k + n & vbCrLf
+                Next
+            Next
+        End If
+        s &= "節点データ" & vbCrLf
+        For j = 0 To n - 1
+            For i = 0 To n - 1
+                s &= "0," & 10 * i & "," & 10 * j & "," & 10 * i + 20 * j & vbCrLf
+            Next
+        Next
+        Return s
+    End Function
+
     Public Sub New()
         Directory.CreateDirectory(Dir)
         KdataChange = 0
