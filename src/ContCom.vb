@@ -379,6 +379,8 @@ Module ContCom
             r = reader.ReadLine.Split(",")
             Nelem = CInt(r(1))
             ReDim NNelem(Nelem, 3)
+        Else
+            Nelem = 0
         End If
         ReDim X(Npoint)
         ReDim Y(Npoint)
