@@ -93,6 +93,15 @@ Public Class TestUtil
     End Function
 
     ''' <summary>
+    ''' Raises the control's own mouse event (OnMouseDown, OnMouseMove, OnMouseUp) with the left
+    ''' button at pixel (px, py).
+    ''' </summary>
+    Public Shared Sub Mouse(ByVal c As Control, ByVal name As String, ByVal px As Single, ByVal py As Single)
+        Dim m = GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        m.Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, CInt(px), CInt(py), 0)})
+    End Sub
+
+    ''' <summary>
     ''' データ → ファイル読み込み with the file name typed in, then 実行.
     ''' </summary>
     Public Function Read(ByVal fname As String) As List(Of String)
