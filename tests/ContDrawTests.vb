@@ -1,0 +1,106 @@
+''' <summary>
+''' グラフ作画: ContDraw1 → ContDraw2 → ContDraw3, and ContDraw3's 戻る and コピー印刷.
+''' </summary>
+Public Class ContDrawTests
+    ''' <summary>
+    ''' グラフ作画 → 次へ → the contour conditions; fill chooses カラーフィル.
+    ''' </summary>
+    Private Shared Function Drawn(ByVal t As TestUtil, ByVal fill As Boolean) As ContDraw3
+        t.Read(t.WriteFile("g.csv", TestUtil.GridData(4, 0)))
+        t.Menu.menuCalc.PerformClick()
+        TestUtil.Find(Of ContDraw1)().Button1.PerformClick()
+        Dim F2 As ContDraw2 = TestUtil.Find(Of ContDraw2)()
+        F2.TextBox3.Text = "8"
+        F2.RadioButton2.Checked = fill
+        F2.RadioButton1.Checked = Not fill
+        F2.Button1.PerformClick()
+        Return TestUtil.Find(Of ContDraw3)()
+    End Function
+
+    ''' <summary>
+    ''' Counts the pixels left of xend (the legend lies right of Xupper) for which test holds.
+    ''' </summary>
+    Private Shared Function Count(ByVal b As Bitmap, ByVal xend As Single, ByVal test As Func(Of Color, Boolean)) As Integer
+        Dim n = 0
+        For px = 0 To CInt(xend)
+            For py = 0 To b.Height - 1
+                If test(b.GetPixel(px, py)) Then n += 1
+            Next
+        Next
+        Return n
+    End Function
+
+    <Fact>
+    Public Sub FillsBandsFromBlueToRed()
+        Using t As New TestUtil()
+            Dim F = Drawn(t, True)
+            Assert.Equal(0F, ZdispMin)
+            Assert.Equal(90.0F, ZdispMax)
+            Assert.Equal(1, Kcolorfill)
+            Dim b = CType(F.PictureBox1.Image, Bitmap)
+            ' ColorSet's scale: the lowest band blue (0, 48, 191), the middle green, the top red (255, 1, 0).
+            Assert.True(Count(b, Xupper, Function(c) c.R = 0 And c.G < 100 And c.B > 127) > 100)
+            Assert.True(Count(b, Xupper, Function(c) c.R = 255 And c.G < 100 And c.B = 0) > 100)
+            Assert.True(Count(b, Xupper, Function(c) c.R = 0 And c.G > 150 And c.B < 150) > 100)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DrawsColouredLinesOnWhite()
+        Using t As New TestUtil()
+            Dim F = Drawn(t, False)
+            Dim b = CType(F.PictureBox1.Image, Bitmap)
+            Dim coloured = Count(b, Xupper, Function(c) Math.Max(c.R, Math.Max(c.G, c.B)) - Math.Min(c.R, Math.Min(c.G, c.B)) > 100)
+            Assert.True(coloured > 100)
+            Assert.True(Count(b, Xupper, Function(c) c.ToArgb() = Color.White.ToArgb()) > 20 * coloured)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BackShowsTheConditionsUsed()
+        Using t As New TestUtil()
+            Dim F = Drawn(t, True)
+            F.Button2.PerformClick()
+            Dim F2 As ContDraw2 = TestUtil.Find(Of ContDraw2)()
+            Assert.Null(TestUtil.Find(Of ContDraw3)())
+            Assert.Equal(8, CInt(F2.TextBox3.Text))
+            Assert.Equal(90, CInt(F2.TextBox2.Text))
+            Assert.True(F2.RadioButton2.Checked)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RefusesNoIntervalsAndPointOnlyData()
+        Using t As New TestUtil()
+            t.Read(t.WriteFile("g.csv", TestUtil.GridData(3, 0)))
+            t.Menu.menuCalc.PerformClick()
+            TestUtil.Find(Of ContDraw1)().Button1.PerformClick()
+            Dim F2 As ContDraw2 = TestUtil.Find(Of ContDraw2)()
+            F2.TextBox3.Text = "0"
+            Assert.Equal({"データエラー"}, TestUtil.Answer(DialogResult.OK, Sub() F2.Button1.PerformClick()))
+            Assert.Null(TestUtil.Find(Of ContDraw3)())
+            F2.Dispose()
+            t.Read(t.WriteFile("p.csv", TestUtil.PointData))
+            t.Menu.menuCalc.PerformClick()
+            Dim F1 As ContDraw1 = TestUtil.Find(Of ContDraw1)()
+            Assert.Equal({"データエラー"}, TestUtil.Answer(DialogResult.OK, Sub() F1.Button1.PerformClick()))
+            Assert.Null(TestUtil.Find(Of ContDraw2)())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintsTheTitleAndTheMap()
+        Using t As New TestUtil()
+            Dim F = Drawn(t, True)
+            Dim pc As New Printing.PreviewPrintController()
+            F.PrintDocument1.PrintController = pc
+            F.Button1.PerformClick()
+            Dim page = pc.GetPreviewPageInfo()
+            Assert.Single(page)
+            Dim b As New Bitmap(page(0).Image)
+            ' The title at (20, 20), and the map left of the page's legend at x = 580.
+            Assert.True(Count(b, 300, Function(c) c.R < 100 And c.G < 100 And c.B < 100) > 50)
+            Assert.True(Count(b, 580, Function(c) c.R = 255 And c.G < 100 And c.B = 0) > 100)
+        End Using
+    End Sub
+End Class
