@@ -1995,6 +1995,10 @@ Public Class ContDraw3
         '
         Dim gr As Graphics
         gr = e.Graphics
+        ' Units of 1/100 inch set as scaled points, since Mono's printer graphics place text in
+        ' points under the default Display unit.
+        gr.PageUnit = GraphicsUnit.Point
+        gr.ScaleTransform(0.72, 0.72)
         '
         Dim font2 As New Font("ＭＳ ゴシック", 12) : Dim brush As Brush = New SolidBrush(Color.Black)
         gr.DrawString(ContCom.Title, font2, brush, 20, 20)
