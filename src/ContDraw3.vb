@@ -2135,6 +2135,8 @@ Public Class ContDraw3
             If e.X > 0 And e.Y > 0 And e.X < PictureBox1.Width And e.Y < PictureBox1.Height Then
                 Xm0 = e.X
                 Ym0 = e.Y
+                Xm1 = e.X
+                Ym1 = e.Y
             End If
         End If
     End Sub

@@ -57,6 +57,21 @@ Public Class ContDrawTests
     End Sub
 
     <Fact>
+    Public Sub DragPansAndAClickDoesNot()
+        Using t As New TestUtil()
+            Dim F = Drawn(t, True)
+            Dim xmove = GetType(ContDraw3).GetField("Xmove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            TestUtil.Mouse(F.PictureBox1, "OnMouseDown", 100, 100)
+            TestUtil.Mouse(F.PictureBox1, "OnMouseMove", 150, 130)
+            TestUtil.Mouse(F.PictureBox1, "OnMouseUp", 150, 130)
+            Assert.Equal(50.0F, CSng(xmove.GetValue(F)))
+            TestUtil.Mouse(F.PictureBox1, "OnMouseDown", 300, 300)
+            TestUtil.Mouse(F.PictureBox1, "OnMouseUp", 300, 300)
+            Assert.Equal(50.0F, CSng(xmove.GetValue(F)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub BackShowsTheConditionsUsed()
         Using t As New TestUtil()
             Dim F = Drawn(t, True)
