@@ -57,6 +57,25 @@ Public Class ContDrawTests
     End Sub
 
     <Fact>
+    Public Sub RedrawsWithGridlinesAndTogglesTheScreenSize()
+        Using t As New TestUtil()
+            Dim F = Drawn(t, True)
+            Dim black As Func(Of Color, Boolean) = Function(c) c.R < 60 And c.G < 60 And c.B < 60
+            Dim before = Count(F.PictureBox1.Image, Xupper, black)
+            F.RadioButton2.PerformClick()
+            F.Button4.PerformClick()
+            Assert.True(Count(F.PictureBox1.Image, Xupper, black) > before + 100)
+            Dim k = Kscreen
+            F.Button3.PerformClick()
+            Assert.Equal(1 - k, Kscreen)
+            Assert.Equal(CStr(Kscreen), File.ReadAllLines(Path.Combine(t.Dir, "ContMenu.tmp"))(1))
+            Assert.Equal(F.PictureBox1.Size, F.PictureBox1.Image.Size)
+            If Kscreen = 1 Then Assert.Equal(New Size(720, 450), F.PictureBox1.Size)
+            Kscreen = k
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DragPansAndAClickDoesNot()
         Using t As New TestUtil()
             Dim F = Drawn(t, True)
