@@ -16,9 +16,7 @@ Public Class MenuTests
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            f.Dispose()
-        Next
+        TestUtil.CloseForms()
         File.Delete(Opt)
         File.Delete(Rec)
     End Sub

@@ -44,7 +44,6 @@ Public Class TestUtil
     Public Sub New()
         Directory.CreateDirectory(Dir)
         KdataChange = 0
-        KdataBackup = 0
         Fm = ""
         UFileA = New String(6) {}
         Menu = New ContMenu()
@@ -54,10 +53,14 @@ Public Class TestUtil
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        CloseForms()
+        Directory.Delete(Dir, True)
+    End Sub
+
+    Public Shared Sub CloseForms()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             f.Dispose()
         Next
-        Directory.Delete(Dir, True)
     End Sub
 
     Public Function WriteFile(ByVal name As String, ByVal text As String) As String
