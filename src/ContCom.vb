@@ -1248,7 +1248,7 @@ Module ContCom
 
     ''' <summary>
     ''' UFileA(0) holds the new name, and slots 1..6 hold the list, newest first. A match in slots
-    ''' 2..6 is removed by the shift; otherwise slot 6 drops off. Example: A, B, C plus C gives C,
+    ''' 1..6 is removed by the shift; otherwise slot 6 drops off. Example: A, B, C plus C gives C,
     ''' A, B.
     ''' </summary>
     Public Sub UFileAddA()
@@ -1260,7 +1260,7 @@ Module ContCom
         Dim kj As Integer
 
         kj = 0
-        For k = 2 To 6
+        For k = 1 To 6
             If UFileA(k) = UFileA(0) Then
                 For j = k - 1 To 0 Step -1
                     UFileA(j + 1) = UFileA(j)

@@ -41,6 +41,8 @@ Public Class ContDat6Tests
         Using t As New TestUtil()
             Dim fe = t.WriteFile("e.csv", TestUtil.ElemData)
             t.Read(fe)
+            t.Read(fe)
+            Assert.Equal({fe}, File.ReadAllLines(Path.Combine(t.Dir, "ContUFileA.tmp")))
             t.Read(t.WriteFile("p.csv", TestUtil.PointData))
             t.Menu.UseFileA2.PerformClick()
             Dim F As ContDat6 = TestUtil.Find(Of ContDat6)()
