@@ -403,8 +403,8 @@ Public Class ContDraw3
             ContCom.Cfix = 1
         End If
         '******
-        ISizeName = CInt(Val(TextBox1.Text))
-        ISizeNum = CInt(Val(TextBox2.Text))
+        If CInt(Val(TextBox1.Text)) > 0 Then ISizeName = CInt(Val(TextBox1.Text)) Else TextBox1.Text = Str(ISizeName)
+        If CInt(Val(TextBox2.Text)) > 0 Then ISizeNum = CInt(Val(TextBox2.Text)) Else TextBox2.Text = Str(ISizeNum)
         '
         '******<y-location of label name>*****
         'ContDraw3Form
@@ -1468,7 +1468,7 @@ Public Class ContDraw3
         '
         '******<end>*****
         '
-        If kfix = Ksnum(1) Then
+        If Ksnumb(kfix) = Ksnum(1) Then
             kset = 1
         Else
             kset = 2

@@ -12,10 +12,17 @@ Public Class ContMenu
     End Sub
 
     ''' <summary>
-    ''' Opens recent-file entry i (1 to 6) with InOut 0, the same value the file-read menu uses; the
-    ''' save menu uses 1.
+    ''' Opens recent-file entry i (1 to 6) with InOut 0 after the same unsaved-data prompt as the
+    ''' file-read menu; the save menu uses 1.
     ''' </summary>
     Private Sub UFileAOpen(ByVal i As Integer)
+        If KdataChange > 0 Then
+            If MsgBox(Fm + "ファイルが変更されていますが、保存なしでよいですか？", MsgBoxStyle.YesNo, "データ変更の警告") = MsgBoxResult.Yes Then
+                KdataChange = 0
+            Else
+                Exit Sub
+            End If
+        End If
         Fm = UFileA(i)
         InOut = 0
         Dim F As New ContDat6()

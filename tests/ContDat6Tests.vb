@@ -44,7 +44,12 @@ Public Class ContDat6Tests
             t.Read(fe)
             Assert.Equal({fe}, File.ReadAllLines(Path.Combine(t.Dir, "ContUFileA.tmp")))
             t.Read(t.WriteFile("p.csv", TestUtil.PointData))
-            t.Menu.UseFileA2.PerformClick()
+            ' Changed data asks first, as the read menu does; No keeps the data and opens nothing.
+            KdataChange = 1
+            Assert.Equal({"データ変更の警告"}, TestUtil.Answer(DialogResult.No, Sub() t.Menu.UseFileA2.PerformClick()))
+            Assert.Null(TestUtil.Find(Of ContDat6)())
+            Assert.Equal(1, KdataChange)
+            TestUtil.Answer(DialogResult.Yes, Sub() t.Menu.UseFileA2.PerformClick())
             Dim F As ContDat6 = TestUtil.Find(Of ContDat6)()
             Assert.Equal(fe, F.TextBox1.Text)
             F.Button2.PerformClick()

@@ -63,7 +63,12 @@ Public Class ContDrawTests
             Dim black As Func(Of Color, Boolean) = Function(c) c.R < 60 And c.G < 60 And c.B < 60
             Dim before = Count(F.PictureBox1.Image, Xupper, black)
             F.RadioButton2.PerformClick()
+            ' An empty or zero text size keeps the size last used.
+            F.TextBox1.Text = ""
+            F.TextBox2.Text = "0"
             F.Button4.PerformClick()
+            Assert.Equal(" 11", F.TextBox1.Text)
+            Assert.Equal(" 9", F.TextBox2.Text)
             Assert.True(Count(F.PictureBox1.Image, Xupper, black) > before + 100)
             Dim k = Kscreen
             F.Button3.PerformClick()
@@ -72,6 +77,25 @@ Public Class ContDrawTests
             Assert.Equal(F.PictureBox1.Size, F.PictureBox1.Image.Size)
             If Kscreen = 1 Then Assert.Equal(New Size(720, 450), F.PictureBox1.Size)
             Kscreen = k
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ALevelThroughANodeKeepsTheEdgesTheNextLevelCrosses()
+        Using t As New TestUtil()
+            ' Node 2 lies on the top level 20, between node 3 below and node 1 above.
+            t.Read(t.WriteFile("t.csv", "プログラム名,Contour" & vbCrLf & "データ種別, 0" & vbCrLf & "三角" & vbCrLf & "節点数, 3" & vbCrLf &
+                "要素数, 1" & vbCrLf & "要素データ" & vbCrLf & " 1, 1, 2, 3" & vbCrLf & "節点データ" & vbCrLf & " 1, 0, 0, 40" & vbCrLf &
+                " 2, 10, 0, 20" & vbCrLf & " 3, 5, 10, 0" & vbCrLf))
+            t.Menu.menuCalc.PerformClick()
+            TestUtil.Find(Of ContDraw1)().Button1.PerformClick()
+            Dim F2 As ContDraw2 = TestUtil.Find(Of ContDraw2)()
+            F2.TextBox2.Text = "20"
+            F2.TextBox3.Text = "2"
+            F2.Button1.PerformClick()
+            ' The crossings kept for a level above 20 lie on edge 1 (nodes 1-2) and edge 3 (nodes 3-1).
+            Dim ksnum = GetType(ContDraw3).GetField("Ksnum", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Assert.Equal({1, 3}, CType(ksnum.GetValue(TestUtil.Find(Of ContDraw3)()), Integer()).Skip(1).Take(2))
         End Using
     End Sub
 
