@@ -872,8 +872,8 @@ Module ContCom
     End Sub
 
     ''' <summary>
-    ''' InStr finds the first dot, so "a.b.csv" gives "a", and a dot in a folder name cuts the path
-    ''' there.
+    ''' InStrRev finds the last dot, which counts only after the last folder separator, so
+    ''' "a.b.csv" gives "a.b" and a dot in a folder name is kept.
     ''' </summary>
     Public Sub FileName(ByVal fxx As String, ByRef fxb As String)
         '********************
@@ -881,8 +881,8 @@ Module ContCom
         '********************
         Dim l As Integer
 
-        l = InStr(fxx, ".")
-        If l > 0 Then
+        l = InStrRev(fxx, ".")
+        If l > InStrRev(fxx, "\") And l > InStrRev(fxx, "/") Then
             fxb = Left(fxx, l - 1)
         Else
             fxb = fxx
@@ -984,6 +984,7 @@ Module ContCom
             pt(k - 1).Y = CInt(Ydraw(k) + 0.001)
         Next k
         gr.FillPolygon(b, pt)
+        b.Dispose()
         If kind > 0 Then
             gr.DrawPolygon(Pens.Black, pt)      '線描画
         End If

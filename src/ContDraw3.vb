@@ -782,6 +782,7 @@ Public Class ContDraw3
                 ContCom.Ydraw(3) = Ybuf(3)
                 ContCom.PaintExe(gr, 3, colorx, 0)
             End If
+            pen1.Dispose()
         Next m
         '
     End Sub
@@ -972,6 +973,7 @@ Public Class ContDraw3
                 End If
             End If
         Next k
+        font1.Dispose()
         '
     End Sub
     '
@@ -1824,6 +1826,7 @@ Public Class ContDraw3
         '******<change-paintexe>*****
         'ContDraw3Form
         '  -->PaintExe
+        PicImage.Dispose()
         PicImage = New Bitmap(PictureBox1.Width, PictureBox1.Height)
         PictureBox1.Image = PicImage
         Dim gr As Graphics = Graphics.FromImage(PictureBox1.Image)
@@ -1847,6 +1850,7 @@ Public Class ContDraw3
         '
         '******<change-paintexe>*****
         '
+        PicImage.Dispose()
         PicImage = New Bitmap(PictureBox1.Width, PictureBox1.Height)
         PictureBox1.Image = PicImage
         Dim gr As Graphics = Graphics.FromImage(PictureBox1.Image)
@@ -1928,6 +1932,8 @@ Public Class ContDraw3
             gr.DrawString(ContCom.NameY, font1, Brushes.Black, 0, 0)
             gr.Transform = qs
         End If
+        font1.Dispose()
+        pen1.Dispose()
         '
     End Sub
     '
@@ -1986,6 +1992,7 @@ Public Class ContDraw3
                 End If
             Next k
         End If
+        font2.Dispose()
         '
     End Sub
     '
@@ -2110,6 +2117,7 @@ Public Class ContDraw3
             'ContDraw3Form
             '  -->PaintExe
             PictureBox1.Size = New System.Drawing.Size(Me.ClientSize.Width - 144, Me.ClientSize.Height - 104)
+            PicImage.Dispose()
             PicImage = New Bitmap(PictureBox1.Width, PictureBox1.Height)
             PictureBox1.Image = PicImage
             Dim gr As Graphics = Graphics.FromImage(PictureBox1.Image)
