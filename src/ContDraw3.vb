@@ -2032,7 +2032,6 @@ Public Class ContDraw3
         DrawExecute(gr)
         '
         ContCom.Kprinter = 0
-        gr.Dispose()
         ContCom.Xlower = CSng(xd1)
         ContCom.Xupper = CSng(xu1)
         ContCom.Ylower = CSng(yl1)

@@ -159,6 +159,9 @@ Public Class ContDrawTests
             ' The title at (20, 20), and the map left of the page's legend at x = 580.
             Assert.True(Count(b, 300, Function(c) c.R < 100 And c.G < 100 And c.B < 100) > 50)
             Assert.True(Count(b, 580, Function(c) c.R = 255 And c.G < 100 And c.B = 0) > 100)
+            ' The same page to the default printer: the page's graphics stay with the print controller.
+            F.PrintDocument1.PrintController = New Printing.StandardPrintController()
+            F.Button1.PerformClick()
         End Using
     End Sub
 End Class
