@@ -174,15 +174,12 @@ Module ContCom
         '*************************************************
         Dim j As Integer
         Dim n1 As Integer
-        Dim n2 As Integer
         Dim kside As Integer
         Dim kseg As Integer
         Dim kelem As Integer = 0
         Dim m1 As Integer
         Dim m2 As Integer
         Dim area As Single
-        Dim xa As Single
-        Dim ya As Single
         Dim xa1 As Single
         Dim ya1 As Single
         Dim xa2 As Single
@@ -191,30 +188,12 @@ Module ContCom
         Dim yb As Single
         Dim xc As Single
         Dim yc As Single
-        Dim dxb As Single
-        Dim dyb As Single
-        Dim dya As Single
-        Dim nb(2) As Integer
         Dim nn(3) As Integer
         Dim xx(3) As Single
         Dim yy(3) As Single
 
         xb = X(kb)
         yb = Y(kb)
-        For kside = 1 To 2
-            If kside = 1 Then
-                kseg = k1
-            Else
-                kseg = k2
-            End If
-            dxb = Math.Abs(xb - X(kseg))
-            dyb = Math.Abs(yb - Y(kseg))
-            If dxb >= dyb Then
-                nb(kside) = 1
-            Else
-                nb(kside) = 2
-            End If
-        Next kside
         '
         kc = 0
         For kelem = 1 To Nelem
@@ -240,10 +219,6 @@ Module ContCom
                     Else
                         kseg = k2
                     End If
-                    dya = yb - Y(kseg)
-                    dxb = X(kseg) - xb
-                    xa = X(kseg)
-                    ya = Y(kseg)
                     '
                     For n1 = 1 To 3
                         '
@@ -590,14 +565,11 @@ Module ContCom
         Dim kc As Integer
         Dim j As Integer
         Dim num1 As Integer
-        Dim num2 As Integer
         Dim kelem As Integer
         Dim ks As Integer
         Dim ks2 As Integer
-        Dim k As Integer
         Dim k1 As Integer
         Dim k2 As Integer
-        Dim k3 As Integer
         Dim area As Single
         Dim slen2 As Single
         Dim slen As Single
@@ -730,7 +702,6 @@ Module ContCom
         Dim kc As Integer
         Dim knum As Integer
         Dim kh As Integer
-        Dim kback As Integer
         Dim kside(,) As Integer
         '
         knum = 2 * Npoint
