@@ -512,7 +512,7 @@ Public Class ContDraw3
         '******<dimension>*****
         '
         Dim k, kflag, kon, koffn, kx, kcheck, ks1, ks2, kc, kn As Integer
-        Dim kcolorstack, ksmin, ksmax, kstp, kflaginit As Integer
+        Dim kbandb, ksmin, ksmax, kstp, kup As Integer
         Dim ks, kside, m, kband As Integer
         Dim z1, z2, zabs, zrate, zzside As Single
         Dim colorx As Color
@@ -672,7 +672,7 @@ Public Class ContDraw3
                     End Select
                 Else
                     'ElemDraw
-                    Select Case kcolorstack
+                    Select Case kbandb
                         ' The previous level touched only one node.
                         Case 1
                             Select Case kband
@@ -749,11 +749,11 @@ Public Class ContDraw3
                 If m = kend And ContCom.Kcolorfill > 0 Then
                     If kband > 0 And ksmax = 0 Then
                         If m < ndiv Then
-                            kflaginit = m + 1
+                            kup = m + 1
                         Else
-                            kflaginit = ndiv
+                            kup = ndiv
                         End If
-                        ColorSet(Kstd(kflaginit), colorx)
+                        ColorSet(Kstd(kup), colorx)
                         LastTreat(gr, kband, m, colorx)
                     End If
                 Else
@@ -764,16 +764,16 @@ Public Class ContDraw3
                         Xsideb(ks) = Xside(ks)
                         Ysideb(ks) = Yside(ks)
                     Next ks
-                    kcolorstack = kband
+                    kbandb = kband
                 End If
             ElseIf kstart = kend And ContCom.Kcolorfill > 0 Then
                 'ElemDraw
                 If kstart < ndiv Then
-                    kflaginit = kstart + 1
+                    kup = kstart + 1
                 Else
-                    kflaginit = ndiv
+                    kup = ndiv
                 End If
-                ColorSet(Kstd(kflaginit), colorx)
+                ColorSet(Kstd(kup), colorx)
                 ContCom.Xdraw(1) = Xbuf(1)
                 ContCom.Xdraw(2) = Xbuf(2)
                 ContCom.Xdraw(3) = Xbuf(3)
@@ -874,10 +874,10 @@ Public Class ContDraw3
         '
         '******<dimension>*****
         '
-        Dim ibuf, istart, kend, k, kdelta, ztdiv As Integer
-        Dim xc, hight, yc, ystep, yzero As Single
+        Dim klift, istart, kend, k, kdelta, ztdiv As Integer
+        Dim xleft, xlabel, xright, ytop, yprev As Single
         Dim ks, kst, ked As Integer
-        Dim x1, y1, xside, yside As Single
+        Dim x1, y1, ylabel, yline As Single
         Dim zmin, zmax, zstep, zvalue, zemax, zemin As Single
         Dim ystr As String
         Dim colorx As Color
@@ -896,14 +896,14 @@ Public Class ContDraw3
         ' Levels are equally spaced, and the top one is set to zmax exactly. zmin 0, zmax 1 and
         ' MeshZ 4 give heights 0, 0.25, 0.5, 0.75, 1 and colour indexes 0, 128, 256, 383, 511.
         zstep = (zmax - zmin) / ztdiv
-        xc = ContCom.Xupper + 35
-        yc = xc + 40
-        hight = yc + 5
-        ystep = ContCom.Ylower
+        xleft = ContCom.Xupper + 35
+        xright = xleft + 40
+        xlabel = xright + 5
+        ytop = ContCom.Ylower
         kdelta = 20
         If ztdiv > 20 Then kdelta = 1
-        ibuf = 4
-        yside = ystep + kdelta * ztdiv
+        klift = 4
+        yline = ytop + kdelta * ztdiv
         '******
         For k = 0 To ztdiv
             If k < ztdiv Then
@@ -916,33 +916,33 @@ Public Class ContDraw3
             ColorSet(Kstd(k), colorx)
             Dim pen1 As New Pen(colorx)
             If k = 0 Then
-                gr.DrawLine(pen1, xc, yside, yc, yside)
+                gr.DrawLine(pen1, xleft, yline, xright, yline)
             Else
-                yside = yside - kdelta
+                yline = yline - kdelta
                 ' Each swatch spans from the previous level's line up to this one in this level's
                 ' colour, the same upper-level rule ElemDraw uses.
                 If ContCom.Kcolorfill > 0 Then
-                    ContCom.Xdraw(1) = xc
-                    ContCom.Xdraw(2) = yc
-                    ContCom.Xdraw(3) = yc
-                    ContCom.Xdraw(4) = xc
-                    ContCom.Ydraw(1) = yside
-                    ContCom.Ydraw(2) = yside
-                    ContCom.Ydraw(3) = yzero
-                    ContCom.Ydraw(4) = yzero
+                    ContCom.Xdraw(1) = xleft
+                    ContCom.Xdraw(2) = xright
+                    ContCom.Xdraw(3) = xright
+                    ContCom.Xdraw(4) = xleft
+                    ContCom.Ydraw(1) = yline
+                    ContCom.Ydraw(2) = yline
+                    ContCom.Ydraw(3) = yprev
+                    ContCom.Ydraw(4) = yprev
                     ContCom.PaintExe(gr, 4, colorx, 0)
                 Else
-                    gr.DrawLine(pen1, xc, yside, yc, yside)
+                    gr.DrawLine(pen1, xleft, yline, xright, yline)
                 End If
             End If
             ' With more than 20 levels, only indexes 0, 64, 128, 192 and 256 are labelled.
             If ztdiv < 21 Or k = 0 Or k = 64 Or k = 128 Or k = 192 Or k = 256 Then
                 ystr = Str(zvalue)
-                xside = yside - ibuf
-                gr.DrawString(ystr, font1, Brushes.Black, hight, xside)
+                ylabel = yline - klift
+                gr.DrawString(ystr, font1, Brushes.Black, xlabel, ylabel)
             End If
             ' Bottom edge of the next swatch.
-            yzero = yside
+            yprev = yline
         Next k
         '******<selection start>*****
         For k = istart To kend
@@ -1260,7 +1260,7 @@ Public Class ContDraw3
         '
         '******<dimension>*****
         '
-        Dim button, bprime, clear, cprime As Integer
+        Dim ksame, kother, ksameb, kotherb As Integer
         Dim k1, k2, ks1, ks2, kc, kx As Integer
         '
         '******<common ks-number clear>*****
@@ -1268,17 +1268,17 @@ Public Class ContDraw3
         For k1 = 1 To 2
             For k2 = 1 To 2
                 If Ksnum(k1) = Ksnumb(k2) Then
-                    button = k1
-                    If button = 1 Then
-                        bprime = 2
+                    ksame = k1
+                    If ksame = 1 Then
+                        kother = 2
                     Else
-                        bprime = 1
+                        kother = 1
                     End If
-                    clear = k2
-                    If clear = 1 Then
-                        cprime = 2
+                    ksameb = k2
+                    If ksameb = 1 Then
+                        kotherb = 2
                     Else
-                        cprime = 1
+                        kotherb = 1
                     End If
                 End If
             Next k2
@@ -1286,8 +1286,8 @@ Public Class ContDraw3
         '
         '******<cross point number,other node number>*****
         '
-        ks1 = Ksnum(button)
-        ks2 = Ksnum(bprime)
+        ks1 = Ksnum(ksame)
+        ks2 = Ksnum(kother)
         ' kc is the node shared by the current edges, and kx is the other end of edge ks2.
         CrossNode(ks1, ks2, kc)
         OtherNode(ks2, kc, kx)
@@ -1296,20 +1296,20 @@ Public Class ContDraw3
         If ContCom.Kcolorfill > 0 Then
             ' Outline order: both current crossings, node kx, the previous crossing on the other
             ' edge, then the previous crossing on the common edge, closing back to the start.
-            ContCom.Xdraw(1) = Xside(button)
-            ContCom.Xdraw(2) = Xside(bprime)
+            ContCom.Xdraw(1) = Xside(ksame)
+            ContCom.Xdraw(2) = Xside(kother)
             ContCom.Xdraw(3) = Xbuf(kx)
-            ContCom.Xdraw(4) = Xsideb(cprime)
-            ContCom.Xdraw(5) = Xsideb(clear)
-            ContCom.Ydraw(1) = Yside(button)
-            ContCom.Ydraw(2) = Yside(bprime)
+            ContCom.Xdraw(4) = Xsideb(kotherb)
+            ContCom.Xdraw(5) = Xsideb(ksameb)
+            ContCom.Ydraw(1) = Yside(ksame)
+            ContCom.Ydraw(2) = Yside(kother)
             ContCom.Ydraw(3) = Ybuf(kx)
-            ContCom.Ydraw(4) = Ysideb(cprime)
-            ContCom.Ydraw(5) = Ysideb(clear)
+            ContCom.Ydraw(4) = Ysideb(kotherb)
+            ContCom.Ydraw(5) = Ysideb(ksameb)
             ContCom.PaintExe(gr, 5, colorx, 0)
         Else
             Dim pen1 As New Pen(colorx)
-            gr.DrawLine(pen1, Xside(button), Yside(button), Xside(bprime), Yside(bprime))
+            gr.DrawLine(pen1, Xside(ksame), Yside(ksame), Xside(kother), Yside(kother))
         End If
         '
     End Sub
@@ -1787,8 +1787,8 @@ Public Class ContDraw3
     '------------------------------------------------------------------------------------------------
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' Opens a new ContDraw2 and closes this window.
-        Dim beth As New ContDraw2()
-        beth.Show()
+        Dim F As New ContDraw2()
+        F.Show()
         Me.Close()
     End Sub
     '------------------------------------------------------------------------------------------------
@@ -1924,13 +1924,13 @@ Public Class ContDraw3
             If ydown > YGstart - x1 * 20 Then ydown = YGstart - x1 * 20
             y1 = x1 * 20
             ' Saves the transform so the rotation applies only to the Y name.
-            Dim qs As System.Drawing.Drawing2D.Matrix = gr.Transform
+            Dim transb As System.Drawing.Drawing2D.Matrix = gr.Transform
             ' The name is drawn at the origin after moving it to (20 * x1, ydown) and rotating by
             ' -90 degrees. It reads bottom to top and starts no lower than YGstart - 20 * x1.
             gr.TranslateTransform(y1, ydown)
             gr.RotateTransform(-90)
             gr.DrawString(ContCom.NameY, font1, Brushes.Black, 0, 0)
-            gr.Transform = qs
+            gr.Transform = transb
         End If
         font1.Dispose()
         pen1.Dispose()
@@ -1943,52 +1943,52 @@ Public Class ContDraw3
         Dim font2 As New Font("ＭＳ ゴシック", CSng(ISizeNum))
         Dim str1 As String
         Dim k As Integer
-        Dim x1, x2, dy, xdelta, ydelta, subx, suby As Single
+        Dim x1, vstep, pstep, xdelta, ydelta, subx, vb As Single
         '******************************
         '
         x1 = CSng(ISizeNum / 9)
         str1 = ""
         If ContCom.MeshX > 0 Then
-            x2 = (ContCom.XaxisMax - ContCom.XaxisMin) / ContCom.MeshX
-            dy = (XGend - XGstart) / ContCom.MeshX
+            vstep = (ContCom.XaxisMax - ContCom.XaxisMin) / ContCom.MeshX
+            pstep = (XGend - XGstart) / ContCom.MeshX
             'numeric of x-axis
             'ContDraw3Form
             '  -->ScaleMake
             ydelta = YGstart + x1 * 2
             subx = XGstart
-            suby = ContCom.XaxisMin
+            vb = ContCom.XaxisMin
             For k = 0 To ContCom.MeshX
-                ScaleMake(suby, ContCom.Ksfx, str1)
+                ScaleMake(vb, ContCom.Ksfx, str1)
                 ' Centres each X label at 2.5 * x1 px per character of the formatted string.
                 xdelta = subx - x1 * 2.5 * Len(str1)
                 gr.DrawString(str1, font2, Brushes.Black, xdelta, ydelta)
-                subx = subx + dy
+                subx = subx + pstep
                 ' The last label uses XaxisMax itself rather than the summed step, avoiding
                 ' rounding drift.
                 If k < ContCom.MeshX - 1 Then
-                    suby = suby + x2
+                    vb = vb + vstep
                 Else
-                    suby = ContCom.XaxisMax
+                    vb = ContCom.XaxisMax
                 End If
             Next k
         End If
         If ContCom.MeshY > 0 Then
-            x2 = (ContCom.YaxisMax - ContCom.YaxisMin) / ContCom.MeshY
-            dy = (YGstart - YGend) / ContCom.MeshY
+            vstep = (ContCom.YaxisMax - ContCom.YaxisMin) / ContCom.MeshY
+            pstep = (YGstart - YGend) / ContCom.MeshY
             'numeric of y-axis change
             ydelta = YGstart - x1 * 10
-            suby = ContCom.YaxisMin
+            vb = ContCom.YaxisMin
             For k = 0 To ContCom.MeshY
                 'ContDraw3Form
                 '  -->ScaleMake
-                ScaleMake(suby, ContCom.Ksfy, str1)
+                ScaleMake(vb, ContCom.Ksfy, str1)
                 xdelta = XGstart - x1 * ContCom.CYfigure * 8 * Len(str1)
                 gr.DrawString(str1, font2, Brushes.Black, xdelta, ydelta)
-                ydelta = ydelta - dy
+                ydelta = ydelta - pstep
                 If k < ContCom.MeshY - 1 Then
-                    suby = suby + x2
+                    vb = vb + vstep
                 Else
-                    suby = ContCom.YaxisMax
+                    vb = ContCom.YaxisMax
                 End If
             Next k
         End If
@@ -2158,12 +2158,12 @@ Public Class ContDraw3
     'PictureBox1_MouseMove
     '------------------------------------------------------------------------------------------------
     Private Sub PictureBox1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseMove
-        Dim ktime As Integer = 5
+        Dim kdist As Integer = 5
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' Redraws only after moving more than 5 px from both the anchor and the last drawn
             ' point, limiting repaints during a drag.
-            If (Math.Abs(e.X - Xm0) > ktime Or Math.Abs(e.Y - Ym0) > ktime) And _
-               (Math.Abs(e.X - Xm1) > ktime Or Math.Abs(e.Y - Ym1) > ktime) Then
+            If (Math.Abs(e.X - Xm0) > kdist Or Math.Abs(e.Y - Ym0) > kdist) And _
+               (Math.Abs(e.X - Xm1) > kdist Or Math.Abs(e.Y - Ym1) > kdist) Then
                 If e.X > 0 And e.Y > 0 And e.X < PictureBox1.Width And e.Y < PictureBox1.Height Then
                     Xm1 = e.X
                     Ym1 = e.Y
