@@ -167,7 +167,7 @@ Public Class ContDraw3
         '******<colorx set>*****
         'ContDraw3Form
         '  -->ElemDraw,ElemDraw
-        Select Case CInt(Int(kdiv / 128))
+        Select Case Int(kdiv / 128)
             ' Colour scale over 0..511. From 0 to 127 it is blue with rising green, from 128 to
             ' 255 green rises as blue falls, from 256 to 383 red rises on full green, and from 384
             ' to 511 green falls on full red. For example, kdiv = 200 gives n = 72 and colour (0,
@@ -415,8 +415,8 @@ Public Class ContDraw3
             ncount = 0
         End If
         ' Scale factors against the default sizes of 11 and 9 points, equal to 1 at the defaults.
-        ix0 = CSng(ISizeName) / 11
-        ix1 = CSng(ISizeNum) / 9
+        ix0 = ISizeName / 11
+        ix1 = ISizeNum / 9
         '
         '******<x,y-axis definition>*****
         'ContDraw3Form
@@ -432,7 +432,7 @@ Public Class ContDraw3
         If ContCom.XlenStd = -1 Then
             ksrate = klenx / kleny
             If ksrate > 1.2 Then
-                ix1 = CSng((YGstart - YGend) * 1.2 / ksrate)
+                ix1 = (YGstart - YGend) * 1.2 / ksrate
                 YGend = YGstart - ix1
             End If
             XGend = XGstart + (YGstart - YGend) * ksrate / ContCom.Cfix
@@ -881,7 +881,7 @@ Public Class ContDraw3
         Dim zmin, zmax, zstep, zvalue, zemax, zemin As Single
         Dim ystr As String
         Dim colorx As Color
-        Dim font1 As New Font("ＭＳ ゴシック", CSng(9))
+        Dim font1 As New Font("ＭＳ ゴシック", 9)
         '
         '******<定数・変数の設定>*****
         '
@@ -1510,7 +1510,7 @@ Public Class ContDraw3
         If k1 = 0 Then
             ib = Str(CInt(vb))
         Else
-            vbb = CSng(Math.Pow(10, k1))
+            vbb = Math.Pow(10, k1)
             ' CInt rounds halves to even, so 0.25 with ksf = 1 gives 0.2.
             ib = Str(CInt(vb * vbb) / vbb)
             k4 = Len(ib)
@@ -1870,7 +1870,7 @@ Public Class ContDraw3
     '当ファイルの空欄格納ルーチン
     Private Sub AxisDraw(ByRef gr As Graphics)
         '
-        Dim font1 As New Font("ＭＳ ゴシック", CSng(ISizeName))
+        Dim font1 As New Font("ＭＳ ゴシック", ISizeName)
         Dim pen1 As New Pen(Color.Black)
         Dim str0 As String
         Dim k As Integer
@@ -1901,9 +1901,9 @@ Public Class ContDraw3
             End If
         End If
         'y-position of label name
-        x1 = CSng(ISizeName / 11)
+        x1 = ISizeName / 11
         If ContCom.NameX <> "" Then
-            y1 = CSng(0.5 * (XGend + XGstart))
+            y1 = 0.5 * (XGend + XGstart)
             'ContDraw3Form
             '  -->AxisXDraw
             str0 = ContCom.NameX
@@ -1916,7 +1916,7 @@ Public Class ContDraw3
         End If
         'x-position of label name
         If ContCom.NameY <> "" Then
-            y2 = CSng(0.5 * (YGend + YGstart))
+            y2 = 0.5 * (YGend + YGstart)
             'ContDraw3Form
             '  -->AxisYDraw
             str0 = ContCom.NameY
@@ -1940,13 +1940,13 @@ Public Class ContDraw3
     '当ファイルの空欄格納ルーチン
     Private Sub AxisScaleDraw(ByRef gr As Graphics)
         '
-        Dim font2 As New Font("ＭＳ ゴシック", CSng(ISizeNum))
+        Dim font2 As New Font("ＭＳ ゴシック", ISizeNum)
         Dim str1 As String
         Dim k As Integer
         Dim x1, vstep, pstep, xdelta, ydelta, subx, vb As Single
         '******************************
         '
-        x1 = CSng(ISizeNum / 9)
+        x1 = ISizeNum / 9
         str1 = ""
         If ContCom.MeshX > 0 Then
             vstep = (ContCom.XaxisMax - ContCom.XaxisMin) / ContCom.MeshX
@@ -2017,14 +2017,14 @@ Public Class ContDraw3
         xu1 = ContCom.Xupper
         yl1 = ContCom.Ylower
         yu1 = ContCom.Yupper
-        xd2 = CSng(60)
-        xu2 = CSng(xd2 + 720 - 200)
-        yl2 = CSng(yd + 60)
-        yu2 = CSng(yl2 + 450 - 80)
-        ContCom.Xlower = CSng(xd2)
-        ContCom.Xupper = CSng(xu2)
-        ContCom.Ylower = CSng(yl2)
-        ContCom.Yupper = CSng(yu2)
+        xd2 = 60
+        xu2 = xd2 + 720 - 200
+        yl2 = yd + 60
+        yu2 = yl2 + 450 - 80
+        ContCom.Xlower = xd2
+        ContCom.Xupper = xu2
+        ContCom.Ylower = yl2
+        ContCom.Yupper = yu2
         ContCom.Kprinter = 1
         '
         'PrintPage
@@ -2032,10 +2032,10 @@ Public Class ContDraw3
         DrawExecute(gr)
         '
         ContCom.Kprinter = 0
-        ContCom.Xlower = CSng(xd1)
-        ContCom.Xupper = CSng(xu1)
-        ContCom.Ylower = CSng(yl1)
-        ContCom.Yupper = CSng(yu1)
+        ContCom.Xlower = xd1
+        ContCom.Xupper = xu1
+        ContCom.Ylower = yl1
+        ContCom.Yupper = yu1
         '
     End Sub
     '------------------------------------------------------------------------------------------------

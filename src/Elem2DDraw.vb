@@ -9,7 +9,7 @@ Public Class Elem2DDraw
     Private Sub DrawExe()
         Dim k, m As Integer
         Dim xb, yb, xmax, ymax As Single
-        Dim font1 As New Font("ＭＳ ゴシック", CSng(KnumSize))
+        Dim font1 As New Font("ＭＳ ゴシック", KnumSize)
 
         PicImage = New Bitmap(PictureBox1.Width, PictureBox1.Height)
         PictureBox1.Image = PicImage
